@@ -55,6 +55,8 @@ Public Class clsBrowseFF
     Private SysTreeWindow As Integer
     Private CancelbuttonWindow As Integer
     Dim strSelectedFolder As String
+    ' Kept for the dialog's life, so that its callback stays alive after SHBrowseForFolder.
+    Dim udtBI As BrowseInfo
     Dim BFF_Container As Object
 
     Private Const GW_NEXT As Short = 2
@@ -86,7 +88,6 @@ Public Class clsBrowseFF
         ' The trailing Chr(0) terminates the path for the ANSI call; wParam 1 in BFFM_SETSELECTION
         ' means lParam is a path string.
         strSelectedFolder = StartDir & Chr(0)
-        Dim udtBI As BrowseInfo
 
         udtBI.hwndOwner = GetDesktopWindow
         udtBI.lpszTitle = lstrcat(szTitle, "")
@@ -97,14 +98,14 @@ Public Class clsBrowseFF
         End If
 
         udtBI.lpfnCallback = AddressOf BrowseCallbackProc
-        ' This call blocks until the dialog is closed, so BFF_Open returns only after
-        ' BFF_Finalize.
+        ' The dialog stays open after this call returns, until BFF_Finalize.
         lpIDList = SHBrowseForFolder(udtBI)
     End Sub
 
     Public Sub BFF_ChangePath(ByRef mPath As String)
         strSelectedFolder = mPath & Chr(0)
-        SendMessage(DialogWindow, BFFM_SETSELECTION, 1, strSelectedFolder)
+        ' A copy is sent, as the callback sets strSelectedFolder while the message is handled.
+        SendMessage(DialogWindow, BFFM_SETSELECTION, 1, (strSelectedFolder))
     End Sub
     Public Sub BFF_Finalize()
         ' The tree is handed back to the dialog first, so closing and destroying the dialog also
@@ -147,7 +148,7 @@ Public Class clsBrowseFF
                 ' primary screen, so it stays out of view while its tree is lifted into the
                 ' container.
                 MoveWindow(DialogWindow, Screen.PrimaryScreen.Bounds.Width, 0, 480, 480, True)
-                SendMessage(hwnd, BFFM_SETSELECTION, 1, strSelectedFolder)
+                SendMessage(hwnd, BFFM_SETSELECTION, 1, (strSelectedFolder))
 
                 lpIDList = GetWindow(DialogWindow, GW_CHILD)
                 Do While lpIDList <> 0

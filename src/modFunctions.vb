@@ -47,9 +47,8 @@ Module modFunctions
         Dim myImageExtension As String = Path.GetExtension(vsPath).ToLower()
         If myImageExtension = ".jpg" Or myImageExtension = ".jpeg" Then
             Dim fs As New FileStream(vsPath.Trim, FileMode.Open, FileAccess.Read, FileShare.Read)
-            ' Image data is not validated, so only the metadata is needed and the pixels are not
-            ' checked.
-            Dim myImage As Image = Image.FromStream(fs, False, False)
+            ' Loaded from the path: under Mono an image loaded from a stream lists no properties.
+            Dim myImage As Image = Image.FromFile(vsPath.Trim)
             Dim myPropertyItem As PropertyItem
             Dim myProperty As Byte()
             Dim value As String = ""
