@@ -28,6 +28,10 @@ Public Class FormTests
         Return Main.lvwFiles.Items.Cast(Of ListViewItem)().Select(Function(Item) String.Join("|", Item.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(SubItem) SubItem.Text))).ToArray()
     End Function
 
+    Private Function ListedNames() As String()
+        Return Main.lvwFiles.Items.Cast(Of ListViewItem)().Select(Function(Item) Item.Text).ToArray()
+    End Function
+
     Private Sub SelectFiles(ByVal ParamArray Names() As String)
         For Each Item As ListViewItem In Main.lvwFiles.Items
             Item.Selected = Names.Contains(Item.Text)
@@ -102,9 +106,9 @@ Public Class FormTests
     Public Sub ColumnClick_SortsByThatColumn_AndASecondClickReverses()
         OpenMain()
         Raise(Main.lvwFiles, "OnColumnClick", New ColumnClickEventArgs(1))
-        Assert.Equal({"holiday beach.jpg", "my notes.txt", "big file.bin"}, Main.lvwFiles.Items.Cast(Of ListViewItem)().Select(Function(Item) Item.Text))
+        Assert.Equal({"holiday beach.jpg", "my notes.txt", "big file.bin"}, ListedNames())
         Raise(Main.lvwFiles, "OnColumnClick", New ColumnClickEventArgs(1))
-        Assert.Equal({"big file.bin", "my notes.txt", "holiday beach.jpg"}, Main.lvwFiles.Items.Cast(Of ListViewItem)().Select(Function(Item) Item.Text))
+        Assert.Equal({"big file.bin", "my notes.txt", "holiday beach.jpg"}, ListedNames())
     End Sub
 
     <Fact>
@@ -113,7 +117,7 @@ Public Class FormTests
         SelectFiles("my notes.txt", "big file.bin")
         Main.cmdProperCase.PerformClick()
         Assert.Equal({"Big File.bin", "My Notes.txt", "holiday beach.jpg"}, Directory.GetFiles(Folder).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.Ordinal))
-        Assert.Contains("My Notes.txt", Listed()(0) & Listed()(1) & Listed()(2))
+        Assert.Contains("My Notes.txt", ListedNames())
     End Sub
 
     <Fact>
