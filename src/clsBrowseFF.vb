@@ -34,7 +34,7 @@ Public Class clsBrowseFF
     Private Declare Function SetParent Lib "user32" Alias "SetParent" (ByVal hWndChild As Integer, ByVal hWndNewParent As Integer) As Integer
 
     Private Const WM_USER As Integer = &H400S
-    Private Const BFFM_SETSELECTION As Decimal = &H462
+    Private Const BFFM_SETSELECTION As Integer = WM_USER + 102
     Private Const BFFM_INITIALIZED As Short = 1
     Private Const BFFM_SELCHANGED As Short = 2
     Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As String) As Integer
@@ -103,9 +103,8 @@ Public Class clsBrowseFF
     End Sub
 
     Public Sub BFF_ChangePath(ByRef mPath As String)
-        strSelectedFolder = mPath & Chr(0)
-        ' A copy is sent, as the callback sets strSelectedFolder while the message is handled.
-        SendMessage(DialogWindow, BFFM_SETSELECTION, 1, (strSelectedFolder))
+        ' strSelectedFolder changes only when the dialog selects the path (BFFM_SELCHANGED).
+        SendMessage(DialogWindow, BFFM_SETSELECTION, 1, mPath & Chr(0))
     End Sub
     Public Sub BFF_Finalize()
         ' The tree is handed back to the dialog first, so closing and destroying the dialog also
@@ -175,11 +174,11 @@ Public Class clsBrowseFF
                 szTmp = Space(MAX_PATH)
                 ret = SHGetPathFromIDList(lp, szTmp)              ' Extract the path
                 ' When the selection has no file system path, strSelectedFolder keeps the previous
-                ' path.
+                ' path, and the event gives that path.
                 If ret > 0 Then
                     strSelectedFolder = szTmp
                 End If
-                szTmp = StripNulls(szTmp)
+                szTmp = StripNulls(strSelectedFolder)
                 RaiseEvent BFF_PathChanged(szTmp)
                 ' The dialog is hidden again after each selection change.
                 TaskbarHide()

@@ -47,31 +47,38 @@ Module modFunctions
         Dim myImageExtension As String = Path.GetExtension(vsPath).ToLower()
         If myImageExtension = ".jpg" Or myImageExtension = ".jpeg" Then
             Dim fs As New FileStream(vsPath.Trim, FileMode.Open, FileAccess.Read, FileShare.Read)
-            ' Loaded from the path: under Mono an image loaded from a stream lists no properties.
-            Dim myImage As Image = Image.FromFile(vsPath.Trim)
+            Dim myImage As Image = Nothing
             Dim myPropertyItem As PropertyItem
             Dim myProperty As Byte()
             Dim value As String = ""
             Dim sTemp() As String
-            For i As Integer = 0 To myImage.PropertyIdList.Length() - 1
-                myPropertyItem = myImage.GetPropertyItem(myImage.PropertyIdList(i))
-                myProperty = myPropertyItem.Value
-                If myImage.PropertyIdList(i) = 36867 Then
-                    value = Encoding.ASCII.GetString(myProperty)
-                    If value.Trim().Length > 1 Then
-                        sTemp = value.Trim.Split(New Char() {CChar(" ")})
-                        ' Only the date part has its colons turned into dashes, so CDate can parse
-                        ' it while the time part keeps its colons.
-                        value = sTemp(0).Replace(":", "-") & " " & sTemp(1)
-                        GetExifDate = CDate(value)
+            Try
+                ' Loaded from the path: under Mono an image loaded from a stream lists no properties.
+                myImage = Image.FromFile(vsPath.Trim)
+                For i As Integer = 0 To myImage.PropertyIdList.Length() - 1
+                    myPropertyItem = myImage.GetPropertyItem(myImage.PropertyIdList(i))
+                    myProperty = myPropertyItem.Value
+                    If myImage.PropertyIdList(i) = 36867 Then
+                        value = Encoding.ASCII.GetString(myProperty)
+                        If value.Trim().Length > 1 Then
+                            sTemp = value.Trim.Split(New Char() {CChar(" ")})
+                            ' Only the date part has its colons turned into dashes, so CDate can parse
+                            ' it while the time part keeps its colons.
+                            value = sTemp(0).Replace(":", "-") & " " & sTemp(1)
+                            GetExifDate = CDate(value)
+                        End If
+                        ' The scan stops at the first property with this id, even when its value was
+                        ' too short to use.
+                        Exit For
                     End If
-                    ' The scan stops at the first property with this id, even when its value was
-                    ' too short to use.
-                    Exit For
-                End If
-            Next
-            fs.Close()
-            myImage.Dispose()
+                Next
+            Catch
+                ' An image that cannot be read, or a date such as 0000:00:00 00:00:00 or one with
+                ' no time, keeps the creation time.
+            Finally
+                fs.Close()
+                If myImage IsNot Nothing Then myImage.Dispose()
+            End Try
         End If
     End Function
 End Module

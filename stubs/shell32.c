@@ -4,7 +4,7 @@
    path on this machine, and an item id list is a number that stands for one selected path.
    SHBrowseForFolder takes the BROWSEINFO as clsBrowseFF lays it out, calls its callback with
    BFFM_INITIALIZED and returns once the dialog is set up, with no modal loop: the dialog lives
-   on until WM_CLOSE or DestroyWindow. BFFM_SETSELECTION is clsBrowseFF's own value. */
+   on until WM_CLOSE or DestroyWindow. */
 #include <stdlib.h>
 #include <string.h>
 #include <sys/stat.h>
@@ -13,7 +13,7 @@
 #define BIF_BROWSEINCLUDEFILES 0x4000
 #define BFFM_INITIALIZED 1
 #define BFFM_SELCHANGED 2
-#define BFFM_SETSELECTION 0x462
+#define BFFM_SETSELECTIONA 0x466
 
 typedef int (*BFFCALLBACK)(int hwnd, int uMsg, int lParam, int lpData);
 typedef struct {
@@ -41,7 +41,7 @@ static int new_id_list(const char *path)
 static int dialog_proc(unsigned int msg, int wParam, const char *lParam)
 {
     struct stat entry;
-    if (msg == BFFM_SETSELECTION && wParam && stat(lParam, &entry) == 0
+    if (msg == BFFM_SETSELECTIONA && wParam && stat(lParam, &entry) == 0
         && (S_ISDIR(entry.st_mode) || (S_ISREG(entry.st_mode) && (browse_info.ulFlags & BIF_BROWSEINCLUDEFILES)))) {
         selection = new_id_list(lParam);
         if (browse_info.lpfn) browse_info.lpfn(dialog, BFFM_SELCHANGED, selection, browse_info.lParam);

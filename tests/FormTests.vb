@@ -93,6 +93,12 @@ Public Class FormTests
         Main.txtPath.Text = Path.Combine(Other, "missing")
         Raise(Main.txtPath, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
         Assert.Equal("other.txt", Main.lvwFiles.Items(0).Text)
+        ' The shell's call for an item with no file system path, such as id list 0 here, keeps the
+        ' folder the dialog last selected.
+        Dim BrowseFF As Object = GetType(frmMain).GetField("_BrowseFF", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Main)
+        BrowseFF.GetType().GetMethod("BrowseCallbackProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(BrowseFF, New Object() {0, 2, 0, 0})
+        Assert.Equal(Other, Main.txtPath.Text)
+        Assert.Equal("other.txt", Main.lvwFiles.Items(0).Text)
     End Sub
 
     <Fact>

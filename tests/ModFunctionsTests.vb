@@ -24,6 +24,18 @@ Public Class ModFunctionsTests
         Assert.Equal(File.GetCreationTime(Other), GetExifDate(Other))
     End Sub
 
+    <Theory>
+    <InlineData("0000:00:00 00:00:00")>
+    <InlineData("2019:07:04_15:30:45")>
+    <InlineData(Nothing)>
+    Public Sub GetExifDate_GivesTheCreationTimeForAnUnusableDateOrAFileThatIsNoImage_AndClosesTheFile(ByVal TakenDate As String)
+        Dim Jpeg As String = Path.Combine(Folder, "a.jpg")
+        Dim Latin1 As Text.Encoding = Text.Encoding.GetEncoding(28591)
+        File.WriteAllText(Jpeg, If(TakenDate Is Nothing, "no image", Latin1.GetString(File.ReadAllBytes(Photo)).Replace("2019:07:04 15:30:45", TakenDate)), Latin1)
+        Assert.Equal(File.GetCreationTime(Jpeg), GetExifDate(Jpeg))
+        File.Open(Jpeg, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Close()
+    End Sub
+
     <Fact>
     Public Sub CreateFolder_MakesTheFolder_AndTakesOneThatExists()
         Dim NewFolder As String = Path.Combine(Folder, "2019-07-04")
