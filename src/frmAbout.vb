@@ -11,10 +11,10 @@ Friend Class frmAbout
     ''' SystemParametersInfo fills.
     ''' </summary>
     Private Structure Rect
-        Dim Left_Renamed As Integer
-        Dim Top_Renamed As Integer
-        Dim Right_Renamed As Integer
-        Dim Bottom_Renamed As Integer
+        Dim Left As Integer
+        Dim Top As Integer
+        Dim Right As Integer
+        Dim Bottom As Integer
     End Structure
     Private Sub CenterForm()
         Dim WorkArea As Rect
@@ -26,10 +26,10 @@ Friend Class frmAbout
         Dim WorkHeight As Integer
         Dim WorkWidth As Integer
         R = SystemParametersInfo(SPI_GETWORKAREA, 0, WorkArea, 0)
-        WorkTop = WorkArea.Top_Renamed
-        WorkBottom = WorkArea.Bottom_Renamed
-        WorkLeft = WorkArea.Left_Renamed
-        WorkRight = WorkArea.Right_Renamed
+        WorkTop = WorkArea.Top
+        WorkBottom = WorkArea.Bottom
+        WorkLeft = WorkArea.Left
+        WorkRight = WorkArea.Right
         ' Places the form's middle at about 36% of the work-area bottom, above true centre. For
         ' example, a bottom of 1040 and a height of 141 give 371 - 70.5, rounded to 300.
         WorkHeight = CInt((WorkBottom / 2.8) - (Me.Height / 2))
@@ -69,10 +69,10 @@ Friend Class frmAbout
 
         'Keep the form on top of all other windows.
         Call SetWindowPos(Me.Handle.ToInt32, -1, 0, 0, 0, 0, 3)
-        Dim R_L_T As Integer
-        R_L_T = CInt(GetSetting(My.Application.Info.AssemblyName, "Options", "Width", "0"))
+        Dim SavedWidth As Integer
+        SavedWidth = CInt(GetSetting(My.Application.Info.AssemblyName, "Options", "Width", "0"))
         ' A saved "Width" option above zero closes the form 2500 ms after it loads.
-        If R_L_T > 0 Then
+        If SavedWidth > 0 Then
             Me.CloseMe = 2500
         End If
     End Sub
