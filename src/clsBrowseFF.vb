@@ -126,7 +126,7 @@ Public Class clsBrowseFF
     End Sub
 
     Private Function BrowseCallbackProc(ByVal hwnd As Integer, ByVal uMsg As Integer, ByVal lp As Integer, ByVal pData As Integer) As Integer
-        Dim lpIDList As Integer
+        Dim ChildWindow As Integer
         Dim szClassName As String = ""
         Dim ret As Integer
         Dim szTmp As String
@@ -149,22 +149,22 @@ Public Class clsBrowseFF
                 MoveWindow(DialogWindow, Screen.PrimaryScreen.Bounds.Width, 0, 480, 480, True)
                 SendMessage(hwnd, BFFM_SETSELECTION, 1, (strSelectedFolder))
 
-                lpIDList = GetWindow(DialogWindow, GW_CHILD)
-                Do While lpIDList <> 0
+                ChildWindow = GetWindow(DialogWindow, GW_CHILD)
+                Do While ChildWindow <> 0
 
                     ' The buffer was padded to 14 characters, so both Substring calls below have
                     ' enough characters even when the class name is shorter.
-                    GetClassName(lpIDList, szClassName, 14)
+                    GetClassName(ChildWindow, szClassName, 14)
                     If szClassName.Substring(0, 6) = "Button" Then
-                        GetWindowText(lpIDList, ButtonText, 100)
+                        GetWindowText(ChildWindow, ButtonText, 100)
                         If ButtonText.Substring(0, 6).ToUpper() = "CANCEL" Then
-                            CancelbuttonWindow = lpIDList
+                            CancelbuttonWindow = ChildWindow
                         End If
                     End If
                     If szClassName.Substring(0, 13) = "SysTreeView32" Then
-                        SysTreeWindow = lpIDList
+                        SysTreeWindow = ChildWindow
                     End If
-                    lpIDList = GetWindow(lpIDList, GW_NEXT)
+                    ChildWindow = GetWindow(ChildWindow, GW_NEXT)
                 Loop
                 ' Container must be set before BFF_Open, because the tree view is reparented into
                 ' it here, on the first callback.
