@@ -33,14 +33,14 @@ Public Class clsBrowseFF
     Private Declare Function ShowWindow Lib "user32" (ByVal hWnd As Integer, ByVal nCmdShow As Integer) As Integer
     Private Declare Function SetParent Lib "user32" Alias "SetParent" (ByVal hWndChild As Integer, ByVal hWndNewParent As Integer) As Integer
 
-    Private Const WM_USER As Integer = &H400S
+    Private Const WM_USER As Integer = &H400
     Private Const BFFM_SETSELECTION As Integer = WM_USER + 102
     Private Const BFFM_INITIALIZED As Short = 1
     Private Const BFFM_SELCHANGED As Short = 2
     Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As String) As Integer
 
 
-    Private Const WM_MOVE As Integer = &H3S
+    Private Const WM_MOVE As Integer = &H3
     Private Const GWL_WNDPROC As Short = (-4S)
 
     Private Declare Function SHBrowseForFolder Lib "shell32" (ByRef lpbi As BrowseInfo) As Integer
@@ -83,7 +83,7 @@ Public Class clsBrowseFF
 
     Public Sub BFF_Open(ByVal StartDir As String, Optional ByRef IncludeFiles As Boolean = False)
         Dim lpIDList As Integer     ' Declare variable
-        Dim szTitle, retval As String
+        Dim szTitle As String
         szTitle = ""
         ' The trailing Chr(0) terminates the path for the ANSI call; wParam 1 in BFFM_SETSELECTION
         ' means lParam is a path string.
@@ -131,10 +131,9 @@ Public Class clsBrowseFF
         Dim ret As Integer
         Dim szTmp As String
         Dim ButtonText As String = ""
-        Dim NewRect As RECT
 
-        szClassName = szClassName.PadLeft(14, CType(" ", Char))
-        ButtonText = ButtonText.PadLeft(100, CType(" ", Char))
+        szClassName = szClassName.PadLeft(14, " "c)
+        ButtonText = ButtonText.PadLeft(100, " "c)
 
         On Error Resume Next
 
@@ -147,7 +146,7 @@ Public Class clsBrowseFF
                 ' primary screen, so it stays out of view while its tree is lifted into the
                 ' container.
                 MoveWindow(DialogWindow, Screen.PrimaryScreen.Bounds.Width, 0, 480, 480, True)
-                SendMessage(hwnd, BFFM_SETSELECTION, 1, (strSelectedFolder))
+                SendMessage(hwnd, BFFM_SETSELECTION, 1, strSelectedFolder)
 
                 ChildWindow = GetWindow(DialogWindow, GW_CHILD)
                 Do While ChildWindow <> 0

@@ -18,14 +18,13 @@ Friend Class frmAbout
     End Structure
     Private Sub CenterForm()
         Dim WorkArea As Rect
-        Dim R As Integer
         Dim WorkTop As Integer
         Dim WorkBottom As Integer
         Dim WorkLeft As Integer
         Dim WorkRight As Integer
         Dim WorkHeight As Integer
         Dim WorkWidth As Integer
-        R = SystemParametersInfo(SPI_GETWORKAREA, 0, WorkArea, 0)
+        SystemParametersInfo(SPI_GETWORKAREA, 0, WorkArea, 0)
         WorkTop = WorkArea.Top
         WorkBottom = WorkArea.Bottom
         WorkLeft = WorkArea.Left

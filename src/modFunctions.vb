@@ -61,7 +61,7 @@ Module modFunctions
                     If myImage.PropertyIdList(i) = 36867 Then
                         value = Encoding.ASCII.GetString(myProperty)
                         If value.Trim().Length > 1 Then
-                            sTemp = value.Trim.Split(New Char() {CChar(" ")})
+                            sTemp = value.Trim.Split(New Char() {" "c})
                             ' Only the date part has its colons turned into dashes, so CDate can parse
                             ' it while the time part keeps its colons.
                             value = sTemp(0).Replace(":", "-") & " " & sTemp(1)
