@@ -22,8 +22,8 @@ Friend Class frmAbout
         Dim WorkBottom As Integer
         Dim WorkLeft As Integer
         Dim WorkRight As Integer
-        Dim WorkHeight As Integer
-        Dim WorkWidth As Integer
+        Dim FormTop As Integer
+        Dim FormLeft As Integer
         SystemParametersInfo(SPI_GETWORKAREA, 0, WorkArea, 0)
         WorkTop = WorkArea.Top
         WorkBottom = WorkArea.Bottom
@@ -31,14 +31,14 @@ Friend Class frmAbout
         WorkRight = WorkArea.Right
         ' Places the form's middle at about 36% of the work-area bottom, above true centre. For
         ' example, a bottom of 1040 and a height of 141 give 371 - 70.5, rounded to 300.
-        WorkHeight = CInt((WorkBottom / 2.8) - (Me.Height / 2))
-        WorkWidth = CInt(((WorkRight - Me.Width) / 2))
+        FormTop = CInt((WorkBottom / 2.8) - (Me.Height / 2))
+        FormLeft = CInt(((WorkRight - Me.Width) / 2))
         ' These checks keep the top and left edges inside the work area and the bottom edge above
         ' its bottom.
-        If WorkHeight < WorkTop Then WorkHeight = WorkTop
-        If WorkHeight > WorkBottom - Me.Height Then WorkHeight = WorkBottom - Me.Height
-        If WorkWidth < WorkLeft Then WorkWidth = WorkLeft
-        Me.SetBounds(WorkWidth, WorkHeight, 0, 0, Windows.Forms.BoundsSpecified.X Or Windows.Forms.BoundsSpecified.Y)
+        If FormTop < WorkTop Then FormTop = WorkTop
+        If FormTop > WorkBottom - Me.Height Then FormTop = WorkBottom - Me.Height
+        If FormLeft < WorkLeft Then FormLeft = WorkLeft
+        Me.SetBounds(FormLeft, FormTop, 0, 0, Windows.Forms.BoundsSpecified.X Or Windows.Forms.BoundsSpecified.Y)
     End Sub
 
     Private Sub frmAbout_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Click
